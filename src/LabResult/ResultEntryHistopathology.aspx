@@ -1,9 +1,13 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="ResultEntryHistopathology.aspx.vb"
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="ResultEntryHistopathology.aspx.vb"
     Inherits="LabResult_ResultEntryHistopathology" %>
 
 <%@ Register Assembly="CKEditor.NET" Namespace="CKEditor.NET" TagPrefix="CKEditor" %>
 <html>
     <head>
+        <link rel="stylesheet" href="../lib/jquery-ui/dist/themes/base/jquery-ui.min.css" />
+        <script src="../lib/jquery/dist/jquery.min.js"></script>
+        <script src="../lib/jquery-ui/dist/jquery-ui.min.js"></script>
+        <script src="../Scripts/LabResult.js"></script>
     </head>
     <body>
         <form id="DischargeRequest" runat="server">

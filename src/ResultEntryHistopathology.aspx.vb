@@ -605,6 +605,13 @@ Partial Class LabResult_ResultEntryHistopathology
     Protected Sub btnTempSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTempSave.ServerClick
         SaveHistoResult()
     End Sub
+    Protected Sub btnRetrive_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRetrive.ServerClick
+        For Each itmTemplate As ListItem In chkListGrossTemplates.Items
+            If itmTemplate.Selected Then
+                CKEditorControlGrossDesciption.Text = CKEditorControlGrossDesciption.Text & "<p>" & itmTemplate.Text & "</p>"
+            End If
+        Next
+    End Sub
     Protected Sub btnPrint_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.ServerClick
         Dim _genFn As New GenFunction
         Try

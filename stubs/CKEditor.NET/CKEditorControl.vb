@@ -36,13 +36,11 @@ Namespace CKEditor.NET
             Dim editorPath As String = ResolveUrl(BasePath).TrimEnd("/"c)
             ScriptManager.RegisterClientScriptInclude(Page, GetType(CKEditorControl), "ckeditor", editorPath & "/ckeditor.js")
             ' After an async postback the textarea is new: the old editor goes and a new one takes its place.
-            ' Before each async postback every editor writes its text back into its textarea.
+            ' The editor writes each change back into its textarea, which the postback sends.
             ScriptManager.RegisterStartupScript(Me, GetType(CKEditorControl), ClientID,
                 "if (CKEDITOR.instances['" & ClientID & "']) CKEDITOR.instances['" & ClientID & "'].destroy(true);" &
-                "CKEDITOR.replace('" & ClientID & "', { height: '" & Height.ToString() & "', versionCheck: false });" &
-                "if (window.Sys && Sys.WebForms && !window.ckeditorPostsBack) { window.ckeditorPostsBack = true;" &
-                " Sys.WebForms.PageRequestManager.getInstance().add_initializeRequest(function () {" &
-                " for (var name in CKEDITOR.instances) CKEDITOR.instances[name].updateElement(); }); }", True)
+                "CKEDITOR.replace('" & ClientID & "', { height: '" & Height.ToString() & "', versionCheck: false," &
+                " on: { change: function (evt) { evt.editor.updateElement(); } } });", True)
         End Sub
 
         Public Function LoadPostData(postDataKey As String, postCollection As Collections.Specialized.NameValueCollection) As Boolean Implements IPostBackDataHandler.LoadPostData

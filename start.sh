@@ -9,6 +9,11 @@ run=$root/.run
 mkdir -p "$run/tmp"
 cd "$root"
 
+packages="postgresql nginx-light mono-fastcgi-server4 mono-devel libmono-system-web-extensions4.0-cil curl"
+if ! dpkg -s $packages >/dev/null 2>&1; then
+    apt-get update -q
+    DEBIAN_FRONTEND=noninteractive apt-get install -y -q --no-install-recommends $packages
+fi
 [ -d node_modules ] || npm ci --no-audit --no-fund
 dotnet build src/App.vbproj -nologo -v q
 

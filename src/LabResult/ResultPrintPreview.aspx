@@ -11,6 +11,8 @@
     </head>
     <body>
         <form id="ResultPrintPreview" runat="server">
+            <asp:scriptmanager id="ScriptManager1" runat="server">
+            </asp:scriptmanager>
             <div id="divReports" runat="server">
             </div>
         </form>

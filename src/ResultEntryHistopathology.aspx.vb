@@ -612,6 +612,19 @@ Partial Class LabResult_ResultEntryHistopathology
             End If
         Next
     End Sub
+    ''' <summary>The Pathologist box's list: the lab technicians whose name holds the typed text, as code and name.</summary>
+    <System.Web.Services.WebMethod()>
+    Public Shared Function GetLabTechnicians(ByVal name As String) As Object
+        Return NameList(New LabResultBLL().GetLabTechnicians(name))
+    End Function
+    ''' <summary>The Doctor box's list: the doctors whose name holds the typed text, as code and name.</summary>
+    <System.Web.Services.WebMethod()>
+    Public Shared Function GetDoctors(ByVal name As String) As Object
+        Return NameList(New LabResultBLL().GetDoctors(name))
+    End Function
+    Private Shared Function NameList(ByVal dtNames As DataTable) As Object
+        Return dtNames.Rows.Cast(Of DataRow)().Select(Function(row) New With {.code = row(0), .name = row(1)}).ToArray()
+    End Function
     Protected Sub btnPrint_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.ServerClick
         Dim _genFn As New GenFunction
         Try

@@ -39,6 +39,16 @@ Namespace Cylaza.Mediware.CAS.Core
             Return GetTable("SELECT lt_code, ltc_desc FROM labtech WHERE user_code = @p0", userCode)
         End Function
 
+        ''' <summary>The lab technicians whose name holds the typed text (in any case), by name.</summary>
+        Public Function GetLabTechnicians(ByVal name As String) As DataTable
+            Return GetTable("SELECT lt_code, ltc_desc FROM labtech WHERE strpos(lower(ltc_desc), lower(@p0)) > 0 ORDER BY ltc_desc", name)
+        End Function
+
+        ''' <summary>The doctors whose name holds the typed text (in any case), by name.</summary>
+        Public Function GetDoctors(ByVal name As String) As DataTable
+            Return GetTable("SELECT doc_code, doc_name FROM doctor WHERE strpos(lower(doc_name), lower(@p0)) > 0 ORDER BY doc_name", name)
+        End Function
+
         ''' <summary>The histopathology result of one test of a bill, with the name of its verifying doctor (FCHECKDOCTOR).</summary>
         Public Function GetHistoPathologyResult(ByVal bmcSlno As String, ByVal pdCode As String, ByVal bmcCnt As String, ByVal cancelled As Char) As DataTable
             Return GetTable("SELECT histopathology.*, doctor.doc_name AS fcheckdoctor FROM histopathology" &

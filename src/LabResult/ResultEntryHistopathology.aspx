@@ -330,7 +330,7 @@
                 </td>
                 <td style="text-align:right;">
             Pathologist&nbsp;<input runat="server" type="text" id="txtDoneBy" maxlength="40" style="width: 20%;"
-                    tabindex="15" class="Mandatory" disabled="disabled" name="txtDoneBy"
+                    tabindex="15" class="Mandatory" name="txtDoneBy"
                     autocomplete="off" />
                                             <input id="HidDoneby" runat="server" type="hidden" />
                 </td>

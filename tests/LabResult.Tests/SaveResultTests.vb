@@ -16,16 +16,23 @@ Public Class SaveResultTests
         page.Fields("ChkHideresult") = "on"
         page.Fields("chkproresult") = "on"
         page.Fields("chkCorrelated") = "on"
+        page.Fields("txtDoneBy") = "Dr. Vivek Menon"
+        page.Fields("HidDoneby") = "LT2"
+        page.Fields("txtVerifiedBy") = "Dr. Suresh Kumar"
+        page.Fields("hdnVerifiedBy") = "D1"
         page.Post("btnTempSave")
         Assert.Contains("ShowError('Info','Data saved successfully')", page.Text)
         Assert.DoesNotContain("disabled", page.Tag("btnPrint"))
-        Assert.Equal("LT1", Saved(bill, "lt_code"))
+        Assert.Equal("LT2", Saved(bill, "lt_code"))
+        Assert.Equal("D1", Saved(bill, "hpc_fcheckdocode"))
         Assert.Equal("N", Saved(bill, "tsc_entered"))
 
         Dim again As Site = Site.Open(bill)
         Assert.Equal("L-77", again.Fields("txtLabNo"))
         Assert.Equal("<p><span class='clsfontsize' >Benign naevus</span></p> ", again.Fields("CKEditorControlDiagnosis"))
         Assert.Equal("<p>Reviewed twice.</p>", again.Fields("txtFooterNote"))
+        Assert.Equal("Dr. Vivek Menon", again.Fields("txtDoneBy"))
+        Assert.Equal("DR. SURESH KUMAR", again.Fields("txtVerifiedBy"))
         For Each box As String In {"chkDiagnosis", "ChkHideresult", "chkproresult", "chkCorrelated"}
             Assert.Equal("on", again.Fields(box))
         Next
@@ -43,12 +50,29 @@ Public Class SaveResultTests
             page.Fields(check.Item1) = check.Item2
             page.Post("btnTempSave")
             Assert.Contains(check.Item3, page.Text)
+            Assert.DoesNotContain("disabled", page.Tag("txtDoneBy"))
         Next
         Dim clerk As Site = Site.Open(bill, "CLERK")
         clerk.Post("btnTempSave")
         Assert.Contains("Please enter technician/pathologist", clerk.Text)
+        Assert.Contains("disabled", clerk.Tag("txtDoneBy"))
         Assert.Equal("", Saved(bill, "hpc_slno"))
     End Sub
+
+    <Fact>
+    Public Sub NameListsAnswerTheTypedNamesWithTheirCodes()
+        Assert.Equal("{""d"":[{""code"":""LT2"",""name"":""Dr. Vivek Menon""}]}", PageMethod("GetLabTechnicians", "VIV"))
+        Assert.Equal("{""d"":[{""code"":""D2"",""name"":""Dr. Leela Thomas""},{""code"":""D1"",""name"":""Dr. Suresh Kumar""}]}",
+                     PageMethod("GetDoctors", "dr."))
+        Assert.Equal("{""d"":[]}", PageMethod("GetDoctors", "Nobody Known"))
+    End Sub
+
+    Private Shared Function PageMethod(ByVal method As String, ByVal name As String) As String
+        Using client As New Net.Http.HttpClient()
+            Dim body As New Net.Http.StringContent("{""name"":""" & name & """}", Text.Encoding.UTF8, "application/json")
+            Return client.PostAsync(Site.BaseUrl & "/LabResult/ResultEntryHistopathology.aspx/" & method, body).Result.Content.ReadAsStringAsync().Result
+        End Using
+    End Function
 
     <Fact>
     Public Sub SecondSaveUpdatesTheSameResult()

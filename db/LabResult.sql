@@ -5,7 +5,7 @@ CREATE TABLE patient (pt_no varchar(20) PRIMARY KEY, sac_alias varchar(10), ptc_
 CREATE TABLE doctor (doc_code varchar(20) PRIMARY KEY, doc_name varchar(100) NOT NULL);
 CREATE TABLE bill (bmc_slno varchar(20) PRIMARY KEY, bm_no varchar(20) NOT NULL, bmd_date date NOT NULL,
     ho_code varchar(10) NOT NULL, pt_no varchar(20) NOT NULL REFERENCES patient, doc_code varchar(20) REFERENCES doctor,
-    bmc_ipop char(1) NOT NULL DEFAULT 'O', ttc_pttype varchar(2) NOT NULL DEFAULT 'GE', hospitalname varchar(100));
+    bmc_ipop char(1) DEFAULT 'O', ttc_pttype varchar(2) NOT NULL DEFAULT 'GE', hospitalname varchar(100));
 CREATE TABLE test (pd_code varchar(20) PRIMARY KEY, pdc_desc varchar(100) NOT NULL, pg_code varchar(20));
 CREATE TABLE labtech (lt_code varchar(20) PRIMARY KEY, ltc_desc varchar(100) NOT NULL, user_code varchar(20));
 -- One test of a bill. pdc_testreptype: its report type, H for histopathology; tsc_checked: Y verified, P provisional, N neither; tsc_printed B: blocked from printing;

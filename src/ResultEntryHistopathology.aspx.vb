@@ -94,7 +94,7 @@ Partial Class LabResult_ResultEntryHistopathology
                     If dtBillDetl.Rows(0).Item("PTN_dAYAGE") > 0 Then pt_Age = pt_Age & dtBillDetl.Rows(0).Item("PTN_dAYAGE").ToString & " D"
                 End If
 
-                If (Not IsNothing(dtBillDetl.Rows(0).Item("BMC_IPOP"))) Then
+                If (Not IsDBNull(dtBillDetl.Rows(0).Item("BMC_IPOP"))) Then
                     If dtBillDetl.Rows(0).Item("BMC_IPOP").Trim.Length > 0 Then
                         Select Case dtBillDetl.Rows(0).Item("BMC_IPOP").Trim()
                             Case "I"
@@ -111,7 +111,7 @@ Partial Class LabResult_ResultEntryHistopathology
                 DivDoctor.InnerText = CStr(IIf(Not IsDBNull(dtBillDetl.Rows(0).Item("DOC_NAME")), dtBillDetl.Rows(0).Item("DOC_NAME"), ""))
                 DivPtId.InnerText = CStr(IIf(Not IsDBNull(dtBillDetl.Rows(0).Item("PT_NO")), dtBillDetl.Rows(0).Item("PT_NO"), ""))
                 Dim pt_Sex As String
-                Select Case dtBillDetl.Rows(0).Item("PTC_SEX")
+                Select Case dtBillDetl.Rows(0).Item("PTC_SEX").ToString()
                     Case "M"
                         pt_Sex = "Male"
                     Case "F"
@@ -598,7 +598,7 @@ Partial Class LabResult_ResultEntryHistopathology
             End If
 
         Catch e As Exception
-            _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & e.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, e, "", "")
+            _genFn.RunScript(Me, "ShowError('Warning','There is an error')", False)
             _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & e.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, e, "", "")
         End Try
     End Sub

@@ -22,6 +22,16 @@ Public Class OpenResultEntryTests
     End Sub
 
     <Fact>
+    Public Sub PatientWithoutSexOnBillWithoutIpOpStillLoads()
+        Dim bill As String = Site.NewBill()
+        Site.Sql("INSERT INTO patient (pt_no, ptc_name, ptn_yearage) VALUES (@p0, 'Ravi Das', 30)", bill)
+        Site.Sql("UPDATE bill SET pt_no = @p0, bmc_ipop = NULL WHERE bmc_slno = @p0", bill)
+        Dim page As Site = Site.Open(bill)
+        Assert.Equal("Other/30 Y", page.Inner("DivPtAge"))
+        Assert.DoesNotContain("Failed to load labresult", page.Text)
+    End Sub
+
+    <Fact>
     Public Sub WithoutSessionTheSignInComesFirst()
         Dim page As New Site
         page.Get("/LabResult/ResultEntryHistopathology.aspx?BmcSlno=1001&bmcCnt=1&PdCode=HP01")

@@ -89,6 +89,18 @@ Public Class SaveResultTests
     End Sub
 
     <Fact>
+    Public Sub SaveThatFailsTellsTheUser()
+        Dim page As Site = Site.Open(Site.NewBill())
+        Site.Sql("DELETE FROM histosetting WHERE hps_order = 8")
+        Try
+            page.Post("btnTempSave")
+            Assert.Contains("ShowError('Warning','There is an error')", page.Text)
+        Finally
+            Site.Sql("INSERT INTO histosetting VALUES (8, 'Comment', 'Y')")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VerifiedResultIsNotChanged()
         Dim bill As String = Site.NewBill()
         Dim page As Site = Site.Open(bill)

@@ -366,9 +366,9 @@ Partial Class LabResult_ResultEntryHistopathology
             HistoResult = New HistopathologyDTO
             With HistoResult
                 .PdSubCode = HidPD_CODE.Value.Trim
-                .BillNo = HidBmcSlno.Value.Trim
+                .BmcSlno = HidBmcSlno.Value.Trim
                 .BmcCnt = HidBmcCnt.Value.Trim
-                .BilSlNo = DivBillNo.InnerText.Trim
+                .BillNo = DivBillNo.InnerText.Trim
                 .PdCode = HidPD_CODE.Value.Trim
                 .EntryDone = txtDoneBy.Value.Trim
                 .HDC_ADDITIONAL = txtAditionl.Value.Trim

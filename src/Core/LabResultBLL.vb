@@ -80,14 +80,14 @@ Namespace Cylaza.Mediware.CAS.Core
                 Using connection As Npgsql.NpgsqlConnection = OpenConnection()
                     Using transaction As Npgsql.NpgsqlTransaction = connection.BeginTransaction()
                         Dim verified As Object = NewCommand(connection, "SELECT test.pdc_desc" & BillTests & " WHERE testresult.bmc_slno = @p0" &
-                                                            " AND testresult.bmc_cnt = @p1 AND testresult.tsc_checked = 'Y'", {result.BillNo, result.BmcCnt}).ExecuteScalar()
+                                                            " AND testresult.bmc_cnt = @p1 AND testresult.tsc_checked = 'Y'", {result.BmcSlno, result.BmcCnt}).ExecuteScalar()
                         If verified IsNot Nothing Then
                             result.ReturnStatus = "C"
                             result.ReturnRemark = verified.ToString()
                             Return result
                         End If
                         With result
-                            Dim values() As Object = { .BillNo, .BmcCnt, .PdCode, .LAB_NO, .HPD_COLLECT, .HPD_RECVD, .HPD_REPORTON, .HPC_SPECIMEN,
+                            Dim values() As Object = { .BmcSlno, .BmcCnt, .PdCode, .LAB_NO, .HPD_COLLECT, .HPD_RECVD, .HPD_REPORTON, .HPC_SPECIMEN,
                                 .HPC_SITETAKEN, .HPC_HISTORY, .HPC_CLINICAL, .HPC_MACROSCOPIC, .HPC_MICROSCOPIC, .HPC_DIAGNOSIS, .HDC_COMMENTDETL,
                                 .HPC_ADDENDUM, .HDC_ADDITIONAL, .HDC_COMMENT, .HDC_HOSP, .HPC_DOCTOR, .DoubleCheckDoCode, .HPC_SPECHECK,
                                 .HPC_SITCHECK, .HPC_CLICHECK, .HPC_HISCHECK, .HPC_MACCHECK, .HPC_MICCHECK, .HPC_DIACHECK, .HPC_COMCHECK,
@@ -102,7 +102,7 @@ Namespace Cylaza.Mediware.CAS.Core
                             End If
                             NewCommand(connection, "UPDATE testresult SET lt_code = @p2, tsc_entered = @p3, tsc_resulthide = @p4, tsc_checked = @p5," &
                                        " interepretation = @p6 WHERE bmc_slno = @p0 AND bmc_cnt = @p1",
-                                       { .BillNo, .BmcCnt, .LT_CODE, .TSC_ENTERED, .HideResult, .ProvisionalResult, .FooterNote}).ExecuteNonQuery()
+                                       { .BmcSlno, .BmcCnt, .LT_CODE, .TSC_ENTERED, .HideResult, .ProvisionalResult, .FooterNote}).ExecuteNonQuery()
                         End With
                         transaction.Commit()
                         result.ReturnStatus = "T"

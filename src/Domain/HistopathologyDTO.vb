@@ -2,9 +2,9 @@ Namespace Cylaza.Mediware.CAS.Domain
     ''' <summary>A histopathology result as the entry page saves it, and the outcome of the save.</summary>
     Public Class HistopathologyDTO
         Public Property HPC_SLNO As String
-        Public Property BillNo As String
+        Public Property BmcSlno As String
         Public Property BmcCnt As String
-        Public Property BilSlNo As String
+        Public Property BillNo As String
         Public Property PdCode As String
         Public Property PdSubCode As String
         Public Property Pt_NO As String

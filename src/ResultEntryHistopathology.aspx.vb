@@ -29,8 +29,6 @@ Partial Class LabResult_ResultEntryHistopathology
 
 
         Dim ObjentityParam As New LABParameterSettingDTO()
-        Dim sur As New System.Text.StringBuilder()
-        Dim ScrequiredJs As String = ""
 
         Dim objlabBLL As New LabResultBLL
         ObjentityParam = objlabBLL.GetLabParameter(Session("HoCode"), Session("LbCode"))
@@ -64,12 +62,10 @@ Partial Class LabResult_ResultEntryHistopathology
     Private Sub LoadLabResult()
         Try
             Dim dtResults As New DataTable
-            Dim dtTestdetails As New DataTable
             Dim BmcSlno As String, BmcCnt As String
             Dim PtName As String = ""
             BmcSlno = Request.Item("BmcSlno")
             BmcCnt = Request.Item("bmcCnt")
-            PtName = ""
             Dim ouCode As String = Session("LbCode").ToString().Trim
             Dim PDCode As String
             PDCode = Request.Item("PdCode")
@@ -166,8 +162,6 @@ Partial Class LabResult_ResultEntryHistopathology
                     End If
                 End If
                 lblProcedure.InnerText = CStr(IIf(Not IsDBNull(dtBillDetl.Rows(0).Item("Test")), dtBillDetl.Rows(0).Item("Test"), 0))
-
-                Dim dsSiteTakenSettings As New DataTable
 
                 If Not IsDBNull(dtBillDetl.Rows(0).Item("SMC_DATE")) Then
                     txtCollectedOn.Value = CDate(dtBillDetl.Rows(0).Item("SMC_DATE")).ToString("dd/MM/yyyy", provider:=System.Globalization.CultureInfo.InvariantCulture)
@@ -302,8 +296,6 @@ Partial Class LabResult_ResultEntryHistopathology
 
             Dim iRGiven As Integer = 0
 
-            iRGiven = 0
-
             iRGiven = CType(ViewState("Rights"), DataTable).Select("CMENU_UNIQUEID='ALLOW_LABTECH_CHANGE'").Count
             If iRGiven > 0 Then
                 txtDoneBy.Disabled = False
@@ -312,7 +304,6 @@ Partial Class LabResult_ResultEntryHistopathology
             End If
 
             'Give rights to proviosional result mark
-            iRGiven = 0
             If CType(ViewState("Rights"), DataTable).Select("CMENU_UNIQUEID='PROVI_RESULTMARK_INENTRY'").Count > 0 Then
                 chkproresult.Enabled = True
             Else
@@ -374,7 +365,7 @@ Partial Class LabResult_ResultEntryHistopathology
                 .HDC_ADDITIONAL = txtAditionl.Value.Trim
                 .HDC_COMMENT = txtComment.Value.Trim
 
-                strHDC_COMMENTDETL = String.Concat("", CKEditorControlCommentDetl.Text.ToString())
+                strHDC_COMMENTDETL = CKEditorControlCommentDetl.Text
                 If (strHDC_COMMENTDETL.Length > 0 AndAlso Not strHDC_COMMENTDETL.Contains("font-size:")) Then
                     strHDC_COMMENTDETL = strHDC_COMMENTDETL.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
@@ -382,13 +373,13 @@ Partial Class LabResult_ResultEntryHistopathology
                 .HDC_COMMENTDETL = strHDC_COMMENTDETL
                 .HDC_HOSP = txtHospital.Value.Trim
                 .HPC_CANCEL = "N"
-                strHPC_CLINICAL = String.Concat("", CKEditorControlClinicExp.Text.ToString())
+                strHPC_CLINICAL = CKEditorControlClinicExp.Text
                 If (strHPC_CLINICAL.Length > 0 AndAlso Not strHPC_CLINICAL.Contains("font-size:")) Then
                     strHPC_CLINICAL = strHPC_CLINICAL.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
 
                 .HPC_CLINICAL = strHPC_CLINICAL
-                strHPC_DIAGNOSIS = String.Concat("", CKEditorControlDiagnosis.Text.ToString())
+                strHPC_DIAGNOSIS = CKEditorControlDiagnosis.Text
                 If (strHPC_DIAGNOSIS.Length > 0 AndAlso Not strHPC_DIAGNOSIS.Contains("font-size:")) Then
                     strHPC_DIAGNOSIS = strHPC_DIAGNOSIS.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
@@ -397,34 +388,34 @@ Partial Class LabResult_ResultEntryHistopathology
                 .HPC_DOCTOR = txtRefDoctor.Value.Trim
 
 
-                strHPC_HISTORY = CKEditorControlhistory.Text.ToString()
+                strHPC_HISTORY = CKEditorControlhistory.Text
                 If (strHPC_HISTORY.Length > 0 AndAlso Not strHPC_HISTORY.Contains("font-size:")) Then
                     strHPC_HISTORY = strHPC_HISTORY.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
 
                 .HPC_HISTORY = strHPC_HISTORY
 
-                strHPC_MACROSCOPIC = String.Concat("", CKEditorControlGrossDesciption.Text.ToString())
+                strHPC_MACROSCOPIC = CKEditorControlGrossDesciption.Text
                 If (strHPC_MACROSCOPIC.Length > 0 AndAlso Not strHPC_MACROSCOPIC.Contains("font-size:")) Then
                     strHPC_MACROSCOPIC = strHPC_MACROSCOPIC.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
 
                 .HPC_MACROSCOPIC = strHPC_MACROSCOPIC
-                strHPC_MICROSCOPIC = String.Concat("", CKEditorControlMicroScopicDescription.Text.ToString())
+                strHPC_MICROSCOPIC = CKEditorControlMicroScopicDescription.Text
                 If (strHPC_MICROSCOPIC.Length > 0 AndAlso Not strHPC_MICROSCOPIC.Contains("font-size:")) Then
                     strHPC_MICROSCOPIC = strHPC_MICROSCOPIC.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
 
                 .HPC_MICROSCOPIC = strHPC_MICROSCOPIC
                 .HPC_SLNO = hidHpcSlno.Value.Trim
-                strHPC_SPECIMEN = String.Concat("", CKEditorControlNoSpecimen.Text.ToString())
+                strHPC_SPECIMEN = CKEditorControlNoSpecimen.Text
                 If (strHPC_SPECIMEN.Length > 0 AndAlso Not strHPC_SPECIMEN.Contains("font-size:")) Then
                     strHPC_SPECIMEN = strHPC_SPECIMEN.Replace("<p", "<p><span class='clsfontsize'  ").Replace("</p>", "</span></p> ")
                 End If
 
                 .HPC_SPECIMEN = strHPC_SPECIMEN
 
-                strHPC_SITETAKEN = String.Concat("", CKEditorControlSiteTypSpecimen.Text.ToString())
+                strHPC_SITETAKEN = CKEditorControlSiteTypSpecimen.Text
                 If (strHPC_SITETAKEN.Length > 0 AndAlso Not strHPC_SITETAKEN.Contains("font-size:")) Then
                     strHPC_SITETAKEN = strHPC_SITETAKEN.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                 End If
@@ -526,7 +517,7 @@ Partial Class LabResult_ResultEntryHistopathology
                 End If
 
                 If txtAddendum.Text <> "" Then
-                    HPC_ADDENDUM = String.Concat("", txtAddendum.Text.ToString())
+                    HPC_ADDENDUM = txtAddendum.Text
                     If (HPC_ADDENDUM.Length > 0 AndAlso Not HPC_ADDENDUM.Contains("font-size:")) Then
                         HPC_ADDENDUM = HPC_ADDENDUM.Replace("<p", "<p><span class='clsfontsize' ").Replace("</p>", "</span></p> ")
                     End If
@@ -626,7 +617,6 @@ Partial Class LabResult_ResultEntryHistopathology
         Return dtNames.Rows.Cast(Of DataRow)().Select(Function(row) New With {.code = row(0), .name = row(1)}).ToArray()
     End Function
     Protected Sub btnPrint_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.ServerClick
-        Dim _genFn As New GenFunction
         Try
 
             Dim dtTestDetails As New DataTable
@@ -639,7 +629,6 @@ Partial Class LabResult_ResultEntryHistopathology
 
             If dtTestDetails.Rows.Count > 0 Then
                 Dim iRGivenResultHid As Integer = 0
-                iRGivenResultHid = 0
 
                 iRGivenResultHid = CType(ViewState("Rights"), DataTable).Select("CMENU_UNIQUEID='ALLOW_TO_VIEW_HIDDEN_RESU'").Count
                 dtResults.Columns.Add("BmcSlno")
@@ -760,18 +749,15 @@ Partial Class LabResult_ResultEntryHistopathology
     End Sub
     Protected Sub btnViewpreResult_ServerClick(sender As Object, e As EventArgs) Handles btnViewpreResult.ServerClick
 
-        Dim _genFn As New GenFunction
         Try
             Dim BmcSlno As String
 
             Dim UserRights As DataTable
-            Dim tblTem As New Table
             Dim ResultRigs As Integer
 
             BmcSlno = Request.Item("BmcSlno")
             Dim objMenuBLL As New MenuBLL
             UserRights = objMenuBLL.GetUserMenuData(System.Web.HttpContext.Current.Session("HoCode"), System.Web.HttpContext.Current.Session("UserCode"), System.Web.HttpContext.Current.Session("UserName"), "LR", "S", "")
-            ResultRigs = 0
             ResultRigs = UserRights.Select("CMENU_UNIQUEID='ALLOW_TO_VIEW_HIDDEN_RESU'").Count
             Dim drTestDetl As DataRow
             Dim dtResults As New DataTable
@@ -818,11 +804,8 @@ Partial Class LabResult_ResultEntryHistopathology
 
             If dtResults.Rows.Count > 0 Then
 
-                Dim PrintStat As String
                 Dim Preview As String
                 Dim PrintMode As String
-                PrintMode = ""
-                PrintStat = ""
                 PrintMode = "P"
                 Preview = "ResultPrintPreview.aspx?Page=ResultPreview"
                 Preview = Preview & "&PrintStat=" & "N" & "&Mode=" & PrintMode
